@@ -18,7 +18,7 @@ Partial Public Class MainPage
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles Button1.Click
         Dim dialog As New SaveFileDialog()
         dialog.Filter = "PDF files|*.pdf|All files|*.*"
-        If dialog.ShowDialog() = True Then
+        If Me.file Is Nothing AndAlso dialog.ShowDialog() = True Then
             ' The stream is kept in a field because the rendered bytes arrive later, in the
             ' completion handler.
             file = dialog.OpenFile()
@@ -32,15 +32,17 @@ Partial Public Class MainPage
     End Sub
 
     Private Sub serviceClient_RenderCompleted(ByVal sender As Object, ByVal e As RenderEventArgs)
-        Dim result As RenderingResult = e.RenderingResult
         ' Nothing means no save is pending, so a completion arriving then writes nothing.
         If Me.file IsNot Nothing Then
-            Me.file.Write(result.DocumentBytes, 0, result.DocumentBytes.Length)
-            Me.file.Close()
-            Me.file.Dispose()
-            ' Resetting the field makes any later completion a no-op.
-            Me.file = Nothing
-
+            Try
+                Dim result As RenderingResult = e.RenderingResult
+                Me.file.Write(result.DocumentBytes, 0, result.DocumentBytes.Length)
+            Finally
+                Me.file.Close()
+                Me.file.Dispose()
+                ' Resetting the field makes any later completion a no-op.
+                Me.file = Nothing
+            End Try
         End If
     End Sub
 
